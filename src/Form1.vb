@@ -362,7 +362,8 @@ Public Class Form1
         TextBox9.Text = UCase(TextBox9.Text)
         string2 = "ACDEFGHIKLMNPQRSTVWY"
         Dim string1 As String
-        string1 = TextBox9.Text
+        ' A line break typed into the box under Mono is a bare LF. It is read as CRLF.
+        string1 = Replace(Replace(TextBox9.Text, vbCrLf, vbLf), vbLf, vbCrLf)
         s = ""
         i1 = 1
         ' Text without a leading ">" gets an empty header, so protein 1 always exists and nr(1)
