@@ -1263,6 +1263,8 @@ Public Class Form1
                 RichTextBox1.AppendText("" & vbNewLine)
             Next
             Dim drawFont As New Font("Courier New", 8.25)
+            ' The window paints itself first, so that its first paint does not clear the plot.
+            Application.DoEvents()
             Dim drawGraphics As Graphics = e.CreateGraphics()
             drawGraphics.DrawLine(Pens.Black, x, 400 + y, 600 + x, 400 + y)
             drawGraphics.DrawLine(Pens.Black, x, y, x, 400 + y)
