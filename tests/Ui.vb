@@ -7,6 +7,8 @@ Imports System.Reflection
 ''' answered by a timer that ticks inside the dialog's own message loop.
 ''' </summary>
 Module Ui
+    ' The two test proteins as typed into the box: Mono's TextBox keeps LF line breaks.
+    Public Const Alpha = ">ALPHA" & vbLf & "GASKFLEKYDR" & vbLf & ">BETA" & vbLf & "MSEKAGLLKR"
 
     Function NewForm() As Form1
         Dim f As New Form1()
