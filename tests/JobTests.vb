@@ -45,7 +45,7 @@ Public Class JobTests
             Assert.Equal({137.06025, 0, 0}, {Val(f.TextBox12.Text), Val(f.TextBox2.Text), Val(f.TextBox3.Text)})
             f.ComboBox1.SelectedIndex = 9
             f.TextBox12.Text = "100"
-            f.TextBox9.Text = Alpha
+            f.TextBox9.Text = Proteins
             LoadMasses(f, "956.4324")
             Assert.Contains("1  956.43  1  956.43244  .0 ppm " & Pair, Run(f))
         End Using
@@ -55,7 +55,7 @@ Public Class JobTests
     <Fact>
     Sub LoadMassListAndSearch_GiveARowPerMass()
         Using f = NewForm()
-            f.TextBox9.Text = Alpha
+            f.TextBox9.Text = Proteins
             LoadMasses(f, "1364.5228", "1000.0000")
             Assert.Equal("1  1364.52  1  1364.52143  -1.0 ppm " & Pair & vbLf & "2" & vbTab & "1000.00" & vbLf & "check is completed", Run(f))
         End Using
@@ -68,10 +68,7 @@ Public Class JobTests
     <Fact>
     Sub LoadSpectra_RunScoresRowsWhoseMassHasASpectrum()
         Using f = NewForm()
-            f.TextBox9.Text = Alpha
-            LoadMasses(f, "1364.5228", "889.3114")
-            Press(f.Button5, Data("spectra.mgf"))
-            Dim rows = Run(f).Split(vbLf)
+            Dim rows = RunOnSpectra(f, "1364.5228", "889.3114").Split(vbLf)
             Assert.Equal("1  1364.52  1  1364.52143  -1.0 ppm " & Pair & "  42  65  1..1", rows(0))
             Assert.EndsWith("(-)O(-)  3  1-1", rows(1))
         End Using
@@ -80,7 +77,7 @@ Public Class JobTests
     <Fact>
     Sub WriteToFile_WritesTabSeparatedRowsBesideTheMassList()
         Using f = NewForm()
-            f.TextBox9.Text = Alpha
+            f.TextBox9.Text = Proteins
             Dim list = LoadMasses(f, "1364.5228", "1000.0000")
             Dim written = IO.Path.Combine(IO.Path.GetDirectoryName(list), "masses_DXMSMS.txt")
             f.CheckBox4.Checked = True
@@ -98,10 +95,7 @@ Public Class JobTests
     <Fact>
     Sub SpectrumView_ShowsTheSpectrumWithMatchedIonsInRed()
         Using f = NewForm()
-            f.TextBox9.Text = Alpha
-            LoadMasses(f, "1364.5228")
-            Press(f.Button5, Data("spectra.mgf"))
-            Run(f)
+            RunOnSpectra(f, "1364.5228")
             f.ListBox1.SelectedIndex = 0
             f.Button6.PerformClick()
             Application.DoEvents()

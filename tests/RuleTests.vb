@@ -10,7 +10,7 @@ Public Class RuleTests
     <Fact>
     Sub DigestSites_DecideWherePeptidesStartAndEnd()
         Using f = NewForm()
-            f.TextBox9.Text = Alpha
+            f.TextBox9.Text = Proteins
             f.CheckBox1.Checked = True
             LoadMasses(f, "1278.5064", "1021.4052")
             Assert.StartsWith("1" & vbTab & "1278.51" & vbLf & "2" & vbTab & "1021.41", Run(f))
@@ -28,7 +28,7 @@ Public Class RuleTests
     <Fact>
     Sub CrosslinkSites_KeepPeptidesWithASiteBeforeTheirLastResidue()
         Using f = NewForm()
-            f.TextBox9.Text = Alpha
+            f.TextBox9.Text = Proteins
             f.CheckBox1.Checked = True
             LoadMasses(f, "1063.4158", "980.3172")
             Assert.StartsWith("1" & vbTab & "1063.42" & vbLf & "2" & vbTab & "980.32", Run(f))
@@ -46,7 +46,7 @@ Public Class RuleTests
     <Fact>
     Sub MissedSites_AreCountedExactlyUpToOrNotAtAll()
         Using f = NewForm()
-            f.TextBox9.Text = Alpha
+            f.TextBox9.Text = Proteins
             LoadMasses(f, "1364.5228", "2364.1331", "2316.0028")
             f.CheckBox3.Checked = False
             Dim rows = Run(f)
@@ -62,7 +62,7 @@ Public Class RuleTests
     <Fact>
     Sub DeadEndsAndIntraPeptideOnly_KeepOnlyTheirPartners()
         Using f = NewForm()
-            f.TextBox9.Text = Alpha
+            f.TextBox9.Text = Proteins
             LoadMasses(f, "888.3273", "871.3008", "1364.5228")
             f.CheckBox1.Checked = True
             Dim rows = Run(f)
@@ -82,7 +82,7 @@ Public Class RuleTests
     <Fact>
     Sub SystematicError_MovesAMassIntoTolerance()
         Using f = NewForm()
-            f.TextBox9.Text = Alpha
+            f.TextBox9.Text = Proteins
             LoadMasses(f, "1364.5255")
             Assert.StartsWith("1" & vbTab & "1364.53" & vbLf, Run(f))
             f.TextBox1.Text = "-3"
@@ -93,10 +93,7 @@ Public Class RuleTests
     <Fact>
     Sub Spectrum_OnARowWithoutSpectrumSaysSo()
         Using f = NewForm()
-            f.TextBox9.Text = Alpha
-            LoadMasses(f, "889.3114")
-            Press(f.Button5, Data("spectra.mgf"))
-            Run(f)
+            RunOnSpectra(f, "889.3114")
             f.ListBox1.SelectedIndex = 0
             Assert.Equal("MSMS spectrum is not found.", Press(f.Button6))
             Assert.Equal(1, Application.OpenForms.Count)

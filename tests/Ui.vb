@@ -8,7 +8,7 @@ Imports System.Reflection
 ''' </summary>
 Module Ui
     ' The two test proteins as typed into the box: Mono's TextBox keeps LF line breaks.
-    Public Const Alpha = ">ALPHA" & vbLf & "GASKFLEKYDR" & vbLf & ">BETA" & vbLf & "MSEKAGLLKR"
+    Public Const Proteins = ">ALPHA" & vbLf & "GASKFLEKYDR" & vbLf & ">BETA" & vbLf & "MSEKAGLLKR"
 
     Function NewForm() As Form1
         Dim f As New Form1()
@@ -70,6 +70,16 @@ Module Ui
         IO.File.WriteAllLines(path, masses.Select(Function(m) m & vbTab & "1000" & vbTab & "12.5"))
         Press(f.Button4, path)
         Return path
+    End Function
+
+    ''' <summary>
+    ''' Runs the test proteins on the given masses with the test spectra loaded.
+    ''' </summary>
+    Function RunOnSpectra(f As Form1, ParamArray masses() As String) As String
+        f.TextBox9.Text = Proteins
+        LoadMasses(f, masses)
+        Press(f.Button5, Data("spectra.mgf"))
+        Return Run(f)
     End Function
 
     ''' <summary>
