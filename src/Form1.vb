@@ -1189,6 +1189,7 @@ Public Class Form1
                         s6 = "b" & s1 & seq(j - 1 + i5, k) & st1 & st2 & "  y" & s2 & seq(j + i5, k) & st3 & st4
                     Else
                         s6 = Space(48)
+                        ammå3 = 0 : ammå4 = 0 : ammå5 = 0 : ammå6 = 0 ' no ions on the blank side
                     End If
                     If i5 < p Then
                         ammå1 = (m(i5, q, r) + H + H * (i4 - 1)) / i4
@@ -1212,6 +1213,7 @@ Public Class Form1
                         s = "    b" & s3 & seq(q - 1 + i5, r) & st5 & st6 & "  y" & s4 & seq(q + i5, r) & st7 & st8
                     Else
                         s = Space(64)
+                        ammå1 = 0 : ammå2 = 0 : ammå7 = 0 : ammå8 = 0 ' no ions on the blank side
                     End If
                     s = s6 & s
                     RichTextBox1.AppendText(s & vbNewLine)

@@ -99,4 +99,23 @@ Public Class RuleTests
             Assert.Equal(1, Application.OpenForms.Count)
         End Using
     End Sub
+
+    ' GASKFLEK (8 residues) is shorter than MSEKAGLLK (9): its b7 (733.39) is matched, and the last
+    ' row, blank on its side, matches nothing there.
+    <Fact>
+    Sub SpectrumView_MatchesNoIonOnTheShorterPeptidesBlankRow()
+        Using f = NewForm()
+            RunOnSpectra(f, "2364.1331")
+            f.ListBox1.SelectedIndex = 0
+            f.Button6.PerformClick()
+            Using view = Application.OpenForms.Cast(Of Form)().Single(Function(w) w.Text = "MS/MS spectrum view")
+                Dim table = view.Controls.OfType(Of RichTextBox)().Single()
+                table.Select(table.Text.IndexOf("733.39"), 6)
+                Assert.Equal(Color.Red, table.SelectionColor)
+                Dim blankSide = table.Text.IndexOf("    b8  L") - 48
+                table.Select(blankSide + 5, 9)
+                Assert.NotEqual(Color.Red, table.SelectionColor)
+            End Using
+        End Using
+    End Sub
 End Class
