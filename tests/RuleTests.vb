@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The filters and options that Run rests on, on ALPHA (GASKFLEKYDR) and BETA (MSEKAGLLKR). A
-''' dead-end adds 546.12579 (CBDPS, 2 H2O and 2 H) to the peptide; a pair adds it to both.
+''' dead-end adds 546.12579 (CBDPS, 2 H2O and 2 H) to the peptide; a pair adds it to both. The
+''' site filters are tried on dead-ends only, so that each mass names one peptide.
 ''' </summary>
 Public Class RuleTests
     Const DeadEnd = "  (-)O(-)  3  1-1"
