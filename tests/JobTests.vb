@@ -95,11 +95,7 @@ Public Class JobTests
     <Fact>
     Sub SpectrumView_ShowsTheSpectrumWithMatchedIonsInRed()
         Using f = NewForm()
-            RunOnSpectra(f, "1364.5228")
-            f.ListBox1.SelectedIndex = 0
-            f.Button6.PerformClick()
-            Application.DoEvents()
-            Using view = Application.OpenForms.Cast(Of Form)().Single(Function(w) w.Text = "MS/MS spectrum view")
+            Using view = ShowSpectrum(f, "1364.5228")
                 Dim raw = view.Controls.OfType(Of ListBox)().Single().Items.Cast(Of String)()
                 Assert.Equal({"PEPMASS=1364.52", "END IONS"}, {raw.First(), raw.Last()})
                 Dim table = view.Controls.OfType(Of RichTextBox)().Single()

@@ -106,10 +106,7 @@ Public Class RuleTests
     <Fact>
     Sub SpectrumView_MatchesNoIonOnTheShorterPeptidesBlankRow()
         Using f = NewForm()
-            RunOnSpectra(f, "2364.1331")
-            f.ListBox1.SelectedIndex = 0
-            f.Button6.PerformClick()
-            Using view = Application.OpenForms.Cast(Of Form)().Single(Function(w) w.Text = "MS/MS spectrum view")
+            Using view = ShowSpectrum(f, "2364.1331")
                 Dim table = view.Controls.OfType(Of RichTextBox)().Single()
                 table.Select(table.Text.IndexOf("733.39"), 6)
                 Assert.Equal(Color.Red, table.SelectionColor)

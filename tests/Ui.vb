@@ -83,6 +83,18 @@ Module Ui
     End Function
 
     ''' <summary>
+    ''' Runs the mass on the test spectra, selects its row, presses Spectrum and lets the window
+    ''' that opens paint.
+    ''' </summary>
+    Function ShowSpectrum(f As Form1, mass As String) As Form
+        RunOnSpectra(f, mass)
+        f.ListBox1.SelectedIndex = 0
+        f.Button6.PerformClick()
+        Application.DoEvents()
+        Return Application.OpenForms.Cast(Of Form)().Single(Function(w) w.Text = "MS/MS spectrum view")
+    End Function
+
+    ''' <summary>
     ''' Presses Run and returns the result rows, one a line.
     ''' </summary>
     Function Run(f As Form1) As String
