@@ -499,12 +499,12 @@ Public Class Form1
     ''' Only fills the text box. Update_sequences, which Run also calls, parses it.
     ''' </summary>
     Private Sub Load_Sequences(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        TextBox9.Clear()
         Dim loadDialog As New OpenFileDialog
         loadDialog.InitialDirectory = CurDir()
         loadDialog.Multiselect = False
         loadDialog.Filter = "txt files (*.txt)|*.txt|All files (*.*)|*.*"
-        loadDialog.ShowDialog()
+        If loadDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
+        TextBox9.Clear()
         filename1 = loadDialog.FileName
         FileOpen(1, filename1, OpenMode.Input)
         While Not EOF(1)
@@ -515,8 +515,8 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Reads the file twice: once to count lines, once to read them. Each line needs at least three
-    ''' tab-separated fields: mass first, and the third field is a time in minutes stored in
+    ''' Reads the file twice: once to count lines, once to read them. Each line has tab-separated
+    ''' fields: mass first, and the third field, where there is one, is a time in minutes stored in
     ''' seconds.
     ''' </summary>
     Private Sub Load_DX_MassList(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
@@ -524,7 +524,7 @@ Public Class Form1
         loadDialog.InitialDirectory = CurDir()
         loadDialog.Multiselect = False
         loadDialog.Filter = "txt files (*.txt)|*.txt|All files (*.*)|*.*"
-        loadDialog.ShowDialog()
+        If loadDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         filename2 = loadDialog.FileName
         FileOpen(1, filename2, OpenMode.Input)
         ndx = 0
@@ -542,7 +542,7 @@ Public Class Form1
             ldx(i) = LineInput(1)
             sl = Split(ldx(i), vbTab)
             mdx(i) = Val(sl(0))
-            rtdx(i) = Val(sl(2)) * 60
+            If UBound(sl) >= 2 Then rtdx(i) = Val(sl(2)) * 60
         Next i
         FileClose(1)
     End Sub
@@ -556,7 +556,7 @@ Public Class Form1
         loadDialog.InitialDirectory = CurDir()
         loadDialog.Multiselect = False
         loadDialog.Filter = "mgf files (*.mgf)|*.mgf|All files (*.*)|*.*"
-        loadDialog.ShowDialog()
+        If loadDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         MGF_filename = loadDialog.FileName
         FileOpen(1, MGF_filename, OpenMode.Input)
         np = 0
@@ -1039,8 +1039,8 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Needs a selected row from the last Run, with sequences unchanged since then. It rebuilds ii,
-    ''' i, j, k, p, q and r from that row.
+    ''' Needs a selected pair row from the last Run, with sequences unchanged since then. It rebuilds
+    ''' ii, i, j, k, p, q and r from that row.
     ''' </summary>
     Private Sub drawR(ByVal sender As System.Object, ByVal e1 As System.EventArgs) Handles Button6.Click
         Dim e As New Form
@@ -1061,6 +1061,8 @@ Public Class Form1
             line = Replace(line, "  ", " ")
         Loop
         sl = Split(line, " ")
+        ' Only a row with a pair has the fields below.
+        If UBound(sl) < 11 Then Exit Sub
         ii = Val(sl(0))
         ppms = sl(4)
         k = Val(sl(7))
@@ -1265,9 +1267,9 @@ Public Class Form1
                 RichTextBox1.AppendText("" & vbNewLine)
             Next
             Dim drawFont As New Font("Courier New", 8.25)
-            ' The window paints itself first, so that its first paint does not clear the plot.
-            Application.DoEvents()
-            Dim drawGraphics As Graphics = e.CreateGraphics()
+            ' The plot is drawn on the window's background image, which stays when the window repaints.
+            Dim drawImage As New Bitmap(e.ClientSize.Width, e.ClientSize.Height)
+            Dim drawGraphics As Graphics = Graphics.FromImage(drawImage)
             drawGraphics.DrawLine(Pens.Black, x, 400 + y, 600 + x, 400 + y)
             drawGraphics.DrawLine(Pens.Black, x, y, x, 400 + y)
             Dim value1 As String
@@ -1300,6 +1302,10 @@ Public Class Form1
                     drawGraphics.DrawLine(Pens.Black, xx, y1, x1, y2)
                 End If
             Next
+            e.BackgroundImageLayout = ImageLayout.None
+            e.BackgroundImage = drawImage
+            drawGraphics.Dispose()
+            drawFont.Dispose()
         Else
             MsgBox("MSMS spectrum is not found.")
         End If

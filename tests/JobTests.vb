@@ -17,9 +17,12 @@ Public Class JobTests
         End Using
     End Sub
 
+    ' A cancelled dialog keeps the text that is in the box.
     <Fact>
     Sub LoadSequences_PutsTheFileInTheBox()
         Using f = NewForm()
+            Press(f.Button3)
+            Assert.Equal("TRTESTDIKRASSREADYLINKER", f.TextBox9.Text)
             Press(f.Button3, Data("proteins.txt"))
             Assert.Equal(">ALPHA" & vbCrLf & "GASKFLEKYDR" & vbCrLf & ">BETA" & vbCrLf & "MSEKAGLLKR" & vbCrLf, f.TextBox9.Text)
         End Using
@@ -51,11 +54,13 @@ Public Class JobTests
         End Using
     End Sub
 
-    ' Loading the mass list and searching it: a row for the pair, and one without for 1000.
+    ' Loading the mass list and searching it: a row for the pair, and one without for 1000. A
+    ' cancelled dialog loads nothing.
     <Fact>
     Sub LoadMassListAndSearch_GiveARowPerMass()
         Using f = NewForm()
             f.TextBox9.Text = Proteins
+            Press(f.Button4)
             LoadMasses(f, "1364.5228", "1000.0000")
             Assert.Equal("1  1364.52  1  1364.52143  -1.0 ppm " & Pair & vbLf & "2" & vbTab & "1000.00" & vbLf & "check is completed", Run(f))
         End Using
@@ -64,10 +69,12 @@ Public Class JobTests
     ' Loading spectra and scoring on them. The pair's spectrum is the second in the file. Of its six
     ' peaks, b2 of GASK (129.07), y1 of both (147.11) and the remnants GASK+Mclrest1 (416.21) and
     ' MSEK+Mclrest2 (949.31) match: 5 hits of 12 b and y positions is 42, and 1100 of 1700
-    ' intensity is 65. GASK+O (889.31) has no spectrum and gets no score.
+    ' intensity is 65. GASK+O (889.31) has no spectrum and gets no score. A cancelled dialog loads
+    ' nothing.
     <Fact>
     Sub LoadSpectra_RunScoresRowsWhoseMassHasASpectrum()
         Using f = NewForm()
+            Press(f.Button5)
             Dim rows = RunOnSpectra(f, "1364.5228", "889.3114").Split(vbLf)
             Assert.Equal("1  1364.52  1  1364.52143  -1.0 ppm " & Pair & "  42  65  1..1", rows(0))
             Assert.EndsWith("(-)O(-)  3  1-1", rows(1))
@@ -91,7 +98,7 @@ Public Class JobTests
     End Sub
 
     ' The plot is drawn on the window: its matched peaks are the red lines on the screen once the
-    ' window has painted.
+    ' window has painted, and again once it has painted anew.
     <Fact>
     Sub SpectrumView_ShowsTheSpectrumWithMatchedIonsInRed()
         Using f = NewForm()
@@ -104,12 +111,15 @@ Public Class JobTests
                         table.Select(table.Text.IndexOf(ion), ion.Length)
                         Return table.SelectionColor = Color.Red
                     End Function))
-                Dim plot As New Bitmap(620, 420)
-                Using g = Graphics.FromImage(plot)
-                    g.CopyFromScreen(view.PointToScreen(New Point(20, 20)), Point.Empty, plot.Size)
-                End Using
-                Assert.True(Enumerable.Range(0, 620).Any(Function(x) Enumerable.Range(0, 420).Any(
-                    Function(y) plot.GetPixel(x, y).ToArgb() = Color.Red.ToArgb())))
+                For Each paint In {0, 1}
+                    If paint = 1 Then view.Refresh()
+                    Dim plot As New Bitmap(620, 420)
+                    Using g = Graphics.FromImage(plot)
+                        g.CopyFromScreen(view.PointToScreen(New Point(20, 20)), Point.Empty, plot.Size)
+                    End Using
+                    Assert.True(Enumerable.Range(0, 620).Any(Function(x) Enumerable.Range(0, 420).Any(
+                        Function(y) plot.GetPixel(x, y).ToArgb() = Color.Red.ToArgb())))
+                Next
             End Using
         End Using
     End Sub

@@ -91,12 +91,16 @@ Public Class RuleTests
         End Using
     End Sub
 
+    ' A row with a mass but no pair opens nothing.
     <Fact>
-    Sub Spectrum_OnARowWithoutSpectrumSaysSo()
+    Sub Spectrum_OnARowWithoutSpectrumOrPairShowsNone()
         Using f = NewForm()
-            RunOnSpectra(f, "889.3114")
+            RunOnSpectra(f, "889.3114", "1000.0000")
             f.ListBox1.SelectedIndex = 0
             Assert.Equal("MSMS spectrum is not found.", Press(f.Button6))
+            Assert.Equal(1, Application.OpenForms.Count)
+            f.ListBox1.SelectedIndex = 1
+            f.Button6.PerformClick()
             Assert.Equal(1, Application.OpenForms.Count)
         End Using
     End Sub

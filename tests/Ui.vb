@@ -31,8 +31,8 @@ Module Ui
     End Function
 
     ''' <summary>
-    ''' Presses the button. A file dialog it opens gets path as its file name; a message box is
-    ''' closed with OK, and its text is returned.
+    ''' Presses the button. A file dialog it opens gets path as its file name, or is cancelled
+    ''' without a path; a message box is closed with OK, and its text is returned.
     ''' </summary>
     Function Press(button As Button, Optional path As String = Nothing) As String
         Dim message As String = Nothing
@@ -43,7 +43,7 @@ Module Ui
                     If d.Text = "Open" Then
                         t.Stop()
                         All(d).OfType(Of ComboBox)().First(Function(c) c.Text = "").Text = path
-                        All(d).OfType(Of Button)().First(Function(c) c.Text = "Open").PerformClick()
+                        All(d).OfType(Of Button)().First(Function(c) c.Text = If(path Is Nothing, "Cancel", "Open")).PerformClick()
                         Exit For
                     ElseIf d.GetType().Name = "MessageBoxForm" Then
                         t.Stop()
