@@ -1042,8 +1042,8 @@ Public Class Form1
     ''' Needs a selected pair row from the last Run, with sequences unchanged since then. It rebuilds
     ''' ii, i, j, k, p, q and r from that row.
     ''' </summary>
-    Private Sub drawR(ByVal sender As System.Object, ByVal e1 As System.EventArgs) Handles Button6.Click
-        Dim e As New Form
+    Private Sub drawR(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
+        Dim spectrumView As New Form
         Dim ListBox3 As New ListBox
         Dim ListBox2 As New ListBox
         Dim x As Integer = 20
@@ -1075,11 +1075,11 @@ Public Class Form1
         p = Val(sl2(1)) - q + 1
         If Find_MSMS_L() Then
             Fragments_Match_L()
-            e.Text = "MS/MS spectrum view"
-            e.Width = 950
-            e.Height = 800
-            e.Show()
-            e.Controls.Add(ListBox3)
+            spectrumView.Text = "MS/MS spectrum view"
+            spectrumView.Width = 950
+            spectrumView.Height = 800
+            spectrumView.Show()
+            spectrumView.Controls.Add(ListBox3)
             ListBox3.Location = New Point(770, y)
             ListBox3.Width = 150
             ListBox3.Height = 740
@@ -1097,7 +1097,7 @@ Public Class Form1
             Loop
             FileClose(4)
             Dim RichTextBox1 As New RichTextBox
-            e.Controls.Add(RichTextBox1)
+            spectrumView.Controls.Add(RichTextBox1)
             RichTextBox1.Location = New Point(x, 450)
             RichTextBox1.Width = 730
             RichTextBox1.Height = 300
@@ -1268,7 +1268,7 @@ Public Class Form1
             Next
             Dim drawFont As New Font("Courier New", 8.25)
             ' The plot is drawn on the window's background image, which stays when the window repaints.
-            Dim drawImage As New Bitmap(e.ClientSize.Width, e.ClientSize.Height)
+            Dim drawImage As New Bitmap(spectrumView.ClientSize.Width, spectrumView.ClientSize.Height)
             Dim drawGraphics As Graphics = Graphics.FromImage(drawImage)
             drawGraphics.DrawLine(Pens.Black, x, 400 + y, 600 + x, 400 + y)
             drawGraphics.DrawLine(Pens.Black, x, y, x, 400 + y)
@@ -1302,8 +1302,8 @@ Public Class Form1
                     drawGraphics.DrawLine(Pens.Black, xx, y1, x1, y2)
                 End If
             Next
-            e.BackgroundImageLayout = ImageLayout.None
-            e.BackgroundImage = drawImage
+            spectrumView.BackgroundImageLayout = ImageLayout.None
+            spectrumView.BackgroundImage = drawImage
             drawGraphics.Dispose()
             drawFont.Dispose()
         Else
