@@ -1048,10 +1048,10 @@ Public Class Form1
         Dim ListBox2 As New ListBox
         Dim x As Integer = 20
         Dim y As Integer = 20
-        Dim ammå3, ammå4 As Double ' 1b, 1bcl
-        Dim ammå1, ammå2 As Double ' 2b, 2bcl
-        Dim ammå5, ammå6 As Double ' 1y, 1ycl
-        Dim ammå7, ammå8 As Double ' 2y, 2ycl
+        Dim b1Mass, b1clMass As Double
+        Dim b2Mass, b2clMass As Double
+        Dim y1Mass, y1clMass As Double
+        Dim y2Mass, y2clMass As Double
         Dim sl2() As String
         Dim s1, s2, s3, s4, s6, st1, st2, st3, st4, st5, st6, st7, st8 As String
         Dim c, i5 As Integer
@@ -1170,93 +1170,93 @@ Public Class Form1
                 ' offsets below depend on these widths and on slen.
                 For i5 = 1 To (maxij - 1)
                     If i5 < i Then
-                        ammå3 = (m(i5, j, k) + H + H * (i4 - 1)) / i4
-                        ammå4 = (m(i5, j, k) + H + CLM(CL) + m(p, q, r) + H2O + H + H * (i4 - 1)) / i4
-                        ammå5 = (m(i, j, k) - m(i5, j, k) + H + H2O + H * (i4 - 1)) / i4
-                        ammå6 = (m(i, j, k) - m(i5, j, k) + H + H2O + CLM(CL) + m(p, q, r) + H + H2O + H * (i4 - 1)) / i4
+                        b1Mass = (m(i5, j, k) + H + H * (i4 - 1)) / i4
+                        b1clMass = (m(i5, j, k) + H + CLM(CL) + m(p, q, r) + H2O + H + H * (i4 - 1)) / i4
+                        y1Mass = (m(i, j, k) - m(i5, j, k) + H + H2O + H * (i4 - 1)) / i4
+                        y1clMass = (m(i, j, k) - m(i5, j, k) + H + H2O + CLM(CL) + m(p, q, r) + H + H2O + H * (i4 - 1)) / i4
                         s1 = Format(i5, "###")
                         s1 = s1 + Space(3 - Len(s1))
                         s2 = Format(i - i5, "###")
                         s2 = s2 + Space(3 - Len(s2))
 
-                        st1 = Format(ammå3, "######.00")
+                        st1 = Format(b1Mass, "######.00")
                         st1 = Space(slen - Len(st1)) & st1
-                        st2 = Format(ammå4, "######.00")
+                        st2 = Format(b1clMass, "######.00")
                         st2 = Space(slen - Len(st2)) & st2
-                        st3 = Format(ammå5, "######.00")
+                        st3 = Format(y1Mass, "######.00")
                         st3 = Space(slen - Len(st3)) & st3
-                        st4 = Format(ammå6, "######.00")
+                        st4 = Format(y1clMass, "######.00")
                         st4 = Space(slen - Len(st4)) & st4
 
                         s6 = "b" & s1 & seq(j - 1 + i5, k) & st1 & st2 & "  y" & s2 & seq(j + i5, k) & st3 & st4
                     Else
                         s6 = Space(48)
-                        ammå3 = 0 : ammå4 = 0 : ammå5 = 0 : ammå6 = 0 ' no ions on the blank side
+                        b1Mass = 0 : b1clMass = 0 : y1Mass = 0 : y1clMass = 0 ' no ions on the blank side
                     End If
                     If i5 < p Then
-                        ammå1 = (m(i5, q, r) + H + H * (i4 - 1)) / i4
-                        ammå2 = (m(i5, q, r) + H + CLM(CL) + m(i, j, k) + H2O + H + H * (i4 - 1)) / i4
-                        ammå7 = (m(p, q, r) - m(i5, q, r) + H + H2O + H * (i4 - 1)) / i4
-                        ammå8 = (m(p, q, r) - m(i5, q, r) + H + H2O + CLM(CL) + m(i, j, k) + H + H2O + H * (i4 - 1)) / i4
+                        b2Mass = (m(i5, q, r) + H + H * (i4 - 1)) / i4
+                        b2clMass = (m(i5, q, r) + H + CLM(CL) + m(i, j, k) + H2O + H + H * (i4 - 1)) / i4
+                        y2Mass = (m(p, q, r) - m(i5, q, r) + H + H2O + H * (i4 - 1)) / i4
+                        y2clMass = (m(p, q, r) - m(i5, q, r) + H + H2O + CLM(CL) + m(i, j, k) + H + H2O + H * (i4 - 1)) / i4
                         s3 = Format(i5, "###")
                         s3 = s3 + Space(3 - Len(s3))
                         s4 = Format(p - i5, "###")
                         s4 = s4 + Space(3 - Len(s4))
 
-                        st5 = Format(ammå1, "######.00")
+                        st5 = Format(b2Mass, "######.00")
                         st5 = Space(slen - Len(st5)) & st5
-                        st6 = Format(ammå2, "######.00")
+                        st6 = Format(b2clMass, "######.00")
                         st6 = Space(slen - Len(st6)) & st6
-                        st7 = Format(ammå7, "######.00")
+                        st7 = Format(y2Mass, "######.00")
                         st7 = Space(slen - Len(st7)) & st7
-                        st8 = Format(ammå8, "######.00")
+                        st8 = Format(y2clMass, "######.00")
                         st8 = Space(slen - Len(st8)) & st8
 
                         s = "    b" & s3 & seq(q - 1 + i5, r) & st5 & st6 & "  y" & s4 & seq(q + i5, r) & st7 & st8
                     Else
                         s = Space(64)
-                        ammå1 = 0 : ammå2 = 0 : ammå7 = 0 : ammå8 = 0 ' no ions on the blank side
+                        b2Mass = 0 : b2clMass = 0 : y2Mass = 0 : y2clMass = 0 ' no ions on the blank side
                     End If
                     s = s6 & s
                     RichTextBox1.AppendText(s & vbNewLine)
                     For i2 = 1 To nfr
-                        If Abs(ammå3 - frm(i2)) < frmt(i2) Then
+                        If Abs(b1Mass - frm(i2)) < frmt(i2) Then
                             ' A peak hit by several ions keeps the last label set.
                             RichTextBox1.Select(position + 5, 9)
                             RichTextBox1.SelectionColor = Color.Red
                             frmms(i2) = "1b" & Trim(Str(i5)) & "+" & Trim(Str(i4))
                         End If
-                        If Abs(ammå4 - frm(i2)) < frmt(i2) Then
+                        If Abs(b1clMass - frm(i2)) < frmt(i2) Then
                             RichTextBox1.Select(position + 15, 9)
                             RichTextBox1.SelectionColor = Color.Red
                             frmms(i2) = "1bcl" & Trim(Str(i5)) & "+" & Trim(Str(i4))
                         End If
-                        If Abs(ammå5 - frm(i2)) < frmt(i2) Then
+                        If Abs(y1Mass - frm(i2)) < frmt(i2) Then
                             RichTextBox1.Select(position + 30, 9)
                             RichTextBox1.SelectionColor = Color.Red
                             frmms(i2) = "1y" & Trim(Str(i - i5)) & "+" & Trim(Str(i4))
                         End If
-                        If Abs(ammå6 - frm(i2)) < frmt(i2) Then
+                        If Abs(y1clMass - frm(i2)) < frmt(i2) Then
                             RichTextBox1.Select(position + 40, 9)
                             RichTextBox1.SelectionColor = Color.Red
                             frmms(i2) = "1ycl" & Trim(Str(i - i5)) & "+" & Trim(Str(i4))
                         End If
-                        If Abs(ammå1 - frm(i2)) < frmt(i2) Then
+                        If Abs(b2Mass - frm(i2)) < frmt(i2) Then
                             RichTextBox1.Select(position + 57, 9)
                             RichTextBox1.SelectionColor = Color.Red
                             frmms(i2) = "2b" & Trim(Str(i5)) & "+" & Trim(Str(i4))
                         End If
-                        If Abs(ammå2 - frm(i2)) < frmt(i2) Then
+                        If Abs(b2clMass - frm(i2)) < frmt(i2) Then
                             RichTextBox1.Select(position + 66, 9)
                             RichTextBox1.SelectionColor = Color.Red
                             frmms(i2) = "2bcl" & Trim(Str(i5)) & "+" & Trim(Str(i4))
                         End If
-                        If Abs(ammå7 - frm(i2)) < frmt(i2) Then
+                        If Abs(y2Mass - frm(i2)) < frmt(i2) Then
                             RichTextBox1.Select(position + 82, 9)
                             RichTextBox1.SelectionColor = Color.Red
                             frmms(i2) = "2y" & Trim(Str(p - i5)) & "+" & Trim(Str(i4))
                         End If
-                        If Abs(ammå8 - frm(i2)) < frmt(i2) Then
+                        If Abs(y2clMass - frm(i2)) < frmt(i2) Then
                             RichTextBox1.Select(position + 91, 9)
                             RichTextBox1.SelectionColor = Color.Red
                             frmms(i2) = "2ycl" & Trim(Str(p - i5)) & "+" & Trim(Str(i4))
