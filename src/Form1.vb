@@ -1282,24 +1282,23 @@ Public Class Form1
                 ' The x axis is scaled by frm(nfr), which assumes ascending peak order. Example:
                 ' 500 with a last peak of 2000 gives x = 170.
                 Dim xx As Integer = x + Round(frm(i1) * 600 / frm(nfr))
-                Dim x1 As Integer = xx
-                Dim y1 As Integer = y + 400
+                Dim baseY As Integer = y + 400
                 ' maxfri maps to 400 px.
-                Dim y2 As Integer = y + 400 - fri(i1) * 400 / maxfri
+                Dim peakY As Integer = y + 400 - fri(i1) * 400 / maxfri
                 If frmm(i1) = True Then
-                    drawGraphics.DrawLine(Pens.Red, xx, y1, x1, y2)
-                    ' y2 < 380 means a peak taller than 40 px, which is above 10% of maxfri. Only
-                    ' those are labelled.
-                    If y2 < 380 Then
+                    drawGraphics.DrawLine(Pens.Red, xx, baseY, xx, peakY)
+                    ' peakY < 380 means a peak taller than 40 px, which is above 10% of maxfri.
+                    ' Only those are labelled.
+                    If peakY < 380 Then
                         value1 = Trim(Str(frm(i1)))
                         pp = InStr(value1, ".")
                         If pp > 0 Then value1 = Mid(value1, 1, pp + 2)
-                        drawGraphics.DrawString(value1, drawFont, Brushes.Red, x1, y2 - 12)
+                        drawGraphics.DrawString(value1, drawFont, Brushes.Red, xx, peakY - 12)
                         value1 = frmms(i1)
-                        drawGraphics.DrawString(value1, drawFont, Brushes.Red, x1, y2 - 22)
+                        drawGraphics.DrawString(value1, drawFont, Brushes.Red, xx, peakY - 22)
                     End If
                 Else
-                    drawGraphics.DrawLine(Pens.Black, xx, y1, x1, y2)
+                    drawGraphics.DrawLine(Pens.Black, xx, baseY, xx, peakY)
                 End If
             Next
             spectrumView.BackgroundImageLayout = ImageLayout.None
