@@ -216,7 +216,7 @@ Public Class Form1
         CLM(5) = 652.22885
         CLM(6) = 264.04845
         ' With CLM = -H3O the pair total m1+m2+CLM+2H2O+2H becomes m1+m2+H2O+H.
-        CLM(7) = -19.01839
+        CLM(7) = -H3O
         CLM(8) = 508.08899
         CLcl1(0) = 0
         CLcl1(1) = 87.99829
