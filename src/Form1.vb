@@ -358,24 +358,24 @@ Public Class Form1
     ''' and appends three one-residue pseudo-proteins.
     ''' </summary>
     Private Sub Update_sequences() Handles Button2.Click
-        Dim string2 As String
+        Dim residues As String
         TextBox9.Text = UCase(TextBox9.Text)
-        string2 = "ACDEFGHIKLMNPQRSTVWY"
-        Dim string1 As String
+        residues = "ACDEFGHIKLMNPQRSTVWY"
+        Dim boxText As String
         ' A line break typed into the box under Mono is a bare LF. It is read as CRLF.
-        string1 = Replace(Replace(TextBox9.Text, vbCrLf, vbLf), vbLf, vbCrLf)
+        boxText = Replace(Replace(TextBox9.Text, vbCrLf, vbLf), vbLf, vbCrLf)
         s = ""
         i1 = 1
         ' Text without a leading ">" gets an empty header, so protein 1 always exists and nr(1)
         ' below is valid.
-        If Mid(string1, 1, 1) <> ">" Then
+        If Mid(boxText, 1, 1) <> ">" Then
             s = ">" & vbNewLine
         Else
             s = ">"
             ' The header is copied up to the first carriage return.
-            For ii = i1 + 1 To Len(string1)
-                If Mid(string1, ii, 1) <> vbCr Then
-                    s = s & Mid(string1, ii, 1)
+            For ii = i1 + 1 To Len(boxText)
+                If Mid(boxText, ii, 1) <> vbCr Then
+                    s = s & Mid(boxText, ii, 1)
                 Else
                     s = s & vbNewLine
                     i1 = ii
@@ -385,17 +385,17 @@ Public Class Form1
         End If
         ' Sequence lines keep only the 20 letters. Digits, spaces and other characters are
         ' dropped.
-        For i = i1 To Len(string1)
-            c = Mid(string1, i, 1)
-            If InStr(string2, c) > 0 Then
+        For i = i1 To Len(boxText)
+            c = Mid(boxText, i, 1)
+            If InStr(residues, c) > 0 Then
                 s = s & c
             End If
             If c = ">" Then
                 i1 = i
                 s = s & vbNewLine & ">"
-                For ii = i1 + 1 To Len(string1)
-                    If Mid(string1, ii, 1) <> vbCr Then
-                        s = s & Mid(string1, ii, 1)
+                For ii = i1 + 1 To Len(boxText)
+                    If Mid(boxText, ii, 1) <> vbCr Then
+                        s = s & Mid(boxText, ii, 1)
                     Else
                         s = s & vbNewLine
                         Exit For
@@ -427,7 +427,7 @@ Public Class Form1
                 Next
                 i = ii
             End If
-            If InStr(string2, c) > 0 Then nr(npr) = nr(npr) + 1
+            If InStr(residues, c) > 0 Then nr(npr) = nr(npr) + 1
         Next i
         ListBox4.Items.Clear()
         maxL = nr(1)
@@ -457,7 +457,7 @@ Public Class Form1
                 i = ii
                 j = 0
             End If
-            If InStr(string2, c) > 0 Then
+            If InStr(residues, c) > 0 Then
                 j = j + 1
                 m(1, j, k) = a(Asc(c))
                 seq(j, k) = c
