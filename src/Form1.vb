@@ -1272,12 +1272,12 @@ Public Class Form1
             Dim drawGraphics As Graphics = Graphics.FromImage(drawImage)
             drawGraphics.DrawLine(Pens.Black, x, 400 + y, 600 + x, 400 + y)
             drawGraphics.DrawLine(Pens.Black, x, y, x, 400 + y)
-            Dim value1 As String
-            value1 = Str(maxfri)
-            pp = InStr(value1, ".")
+            Dim labelText As String
+            labelText = Str(maxfri)
+            pp = InStr(labelText, ".")
             ' Keeps the integer part only.
-            If pp > 0 Then value1 = Mid(value1, 1, pp - 1)
-            drawGraphics.DrawString(value1, drawFont, Brushes.Black, x, y)
+            If pp > 0 Then labelText = Mid(labelText, 1, pp - 1)
+            drawGraphics.DrawString(labelText, drawFont, Brushes.Black, x, y)
             For i1 = 1 To nfr
                 ' The x axis is scaled by frm(nfr), which assumes ascending peak order. Example:
                 ' 500 with a last peak of 2000 gives x = 170.
@@ -1290,12 +1290,11 @@ Public Class Form1
                     ' peakY < 380 means a peak taller than 40 px, which is above 10% of maxfri.
                     ' Only those are labelled.
                     If peakY < 380 Then
-                        value1 = Trim(Str(frm(i1)))
-                        pp = InStr(value1, ".")
-                        If pp > 0 Then value1 = Mid(value1, 1, pp + 2)
-                        drawGraphics.DrawString(value1, drawFont, Brushes.Red, xx, peakY - 12)
-                        value1 = frmms(i1)
-                        drawGraphics.DrawString(value1, drawFont, Brushes.Red, xx, peakY - 22)
+                        labelText = Trim(Str(frm(i1)))
+                        pp = InStr(labelText, ".")
+                        If pp > 0 Then labelText = Mid(labelText, 1, pp + 2)
+                        drawGraphics.DrawString(labelText, drawFont, Brushes.Red, xx, peakY - 12)
+                        drawGraphics.DrawString(frmms(i1), drawFont, Brushes.Red, xx, peakY - 22)
                     End If
                 Else
                     drawGraphics.DrawLine(Pens.Black, xx, baseY, xx, peakY)
